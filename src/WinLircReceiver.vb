@@ -32,12 +32,20 @@ Public Class WinLircReceiver
     ''' 1行ごとにDataArrivedを起こす。サーバーが切断したら終わる
     ''' </summary>
     Private Sub Receive()
-        Using reader As New IO.StreamReader(New NetworkStream(socket, True))
-            Dim line As String = reader.ReadLine
-            Do Until line Is Nothing
-                RaiseEvent DataArrived(line)
-                line = reader.ReadLine
+        ' Socket.Receive rather than a stream over it: the stream turns the abort of this thread,
+        ' when the program exits, into an IOException that is reported as unhandled.
+        Dim buffer(127) As Byte
+        Dim received As String = String.Empty
+        Dim count As Integer = socket.Receive(buffer)
+        Do While count > 0
+            received &= Text.Encoding.ASCII.GetString(buffer, 0, count)
+            Dim lineEnd As Integer = received.IndexOf(vbLf)
+            Do While lineEnd >= 0
+                RaiseEvent DataArrived(received.Substring(0, lineEnd))
+                received = received.Substring(lineEnd + 1)
+                lineEnd = received.IndexOf(vbLf)
             Loop
-        End Using
+            count = socket.Receive(buffer)
+        Loop
     End Sub
 End Class
