@@ -7,7 +7,7 @@ Public Class InfraredTests
     Sub StartsAndShowsWhatArrives()
         TestServer.InNewFolder("mapping.txt", "# no keys" & vbLf)
         Using server As New TestServer
-            Dim form As Global.Infrared.Infrared = Global.Infrared.My.MyProject.Forms.Infrared
+            Dim form = Global.Infrared.My.MyProject.Forms.Infrared
             form.Show()
             server.Send(KEY_UP & vbLf)
 
@@ -28,7 +28,7 @@ Public Class InfraredTests
         Process.Start("chmod", "+x a.sh b.sh c.sh").WaitForExit()
         Dim ran As Func(Of String) = Function() If(IO.File.Exists("ran.txt"), String.Join(",", IO.File.ReadAllLines("ran.txt").OrderBy(Function(s) s)), "")
         Using server As New TestServer
-            Dim form As Global.Infrared.Infrared = Global.Infrared.My.MyProject.Forms.Infrared
+            Dim form = Global.Infrared.My.MyProject.Forms.Infrared
             form.Show()
 
             server.Send(KEY_UP & vbLf)
