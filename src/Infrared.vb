@@ -125,17 +125,15 @@ Public Class Infrared
     ''' センサーの値が来た時に
     ''' </summary>
     Private Sub dataArrived(ByVal contents As String)
-        '05 00 KEY UP_KEY_NAME RCVR_NAME 00
-        '0  1  2       3            4    5
+        '0000000000000005 00 UP_KEY_NAME RCVR_NAME
+        '0                1  2           3
         txtRawData.Text = contents
         Dim keyname As String
-        Dim repeatnum As String
 
-        ' Split() breaks on whitespace. Index 2 is the key name and index 3 the repeat field;
+        ' Split() breaks on whitespace. Index 2 is the key name and index 3 the remote's name;
         ' fewer than four fields throws.
         Dim fields As String() = contents.Split()
         keyname = fields(2)
-        repeatnum = fields(3)
         txtAnalyzed.Text = "KEY:" & fields(2) & " " & "Control:" & fields(3)
 
         If Mapping.ContainsKey(keyname) Then
